@@ -51,8 +51,9 @@ Public Class Form1Tests
             Assert.Equal({"10000|Node 1 - Element 10000||", "||1|Node 2 - Element 1"}, shownRows.Skip(209979).Take(2))
             Assert.Equal("||20|Node 2 - Element 20", shownRows.Last())
         End Using
-        Assert.All(XDocument.Load(GridXml).Root.Elements("Node1"), Sub(node1) Assert.Equal(20, node1.Elements("Node2").Count()))
-        Assert.Equal(10000, XDocument.Load(GridXml).Root.Elements("Node1").Count())
+        Dim parents = XDocument.Load(GridXml).Root.Elements("Node1").ToArray()
+        Assert.Equal(10000, parents.Length)
+        Assert.All(parents, Sub(node1) Assert.Equal(20, node1.Elements("Node2").Count()))
     End Sub
 
     <Fact>
@@ -78,12 +79,11 @@ Public Class Form1Tests
         Return GetType(Form1).GetField("Counter", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
     End Function
 
-    ' The lines of one sheet of export.xls, each line's cells joined by "|".
-    Private Shared Function Lines(sheet As Integer) As String()
+    ' The lines of each sheet of export.xls, each line's cells joined by "|".
+    Private Shared Function Sheets() As String()()
         Using file = IO.File.OpenRead(Path.Combine(Application.StartupPath, "export.xls"))
             Dim book As New HSSFWorkbook(file)
-            Dim rows = book.GetSheetAt(sheet)
-            Return Enumerable.Range(0, rows.LastRowNum + 1).Select(Function(row) String.Join("|", Enumerable.Range(0, 4).Select(Function(column) rows.GetRow(row).GetCell(column)?.StringCellValue))).ToArray()
+            Return Enumerable.Range(0, book.NumberOfSheets).Select(Function(index) book.GetSheetAt(index)).Select(Function(rows) Enumerable.Range(0, rows.LastRowNum + 1).Select(Function(row) String.Join("|", Enumerable.Range(0, 4).Select(Function(column) rows.GetRow(row).GetCell(column)?.StringCellValue))).ToArray()).ToArray()
         End Using
     End Function
 
@@ -96,7 +96,7 @@ Public Class Form1Tests
             Assert.Equal(7, ClickExcelExport(form))
             Assert.Equal(14, ClickExcelExport(form))
         End Using
-        Assert.Equal({"Node1_ID|Node1_Name||", "1|Alpha||", "||Node2_ID|Node2_Name", "||1|apple", "||2|berry", "3|Alpine||", "||Node2_ID|Node2_Name", "||1|avocado", "||2|blueberry"}, Lines(0))
+        Assert.Equal({"Node1_ID|Node1_Name||", "1|Alpha||", "||Node2_ID|Node2_Name", "||1|apple", "||2|berry", "3|Alpine||", "||Node2_ID|Node2_Name", "||1|avocado", "||2|blueberry"}, Sheets()(0))
     End Sub
 
     <Fact>
@@ -107,10 +107,10 @@ Public Class Form1Tests
             Assert.Equal(210000, ClickExcelExport(form))
         End Using
         ' Each of the 10000 parents brings a header line for its children: 220001 lines in all.
-        Dim sheets = {Lines(0), Lines(1), Lines(2), Lines(3)}
-        Assert.Equal({65536, 65536, 65536, 23393}, sheets.Select(Function(sheet) sheet.Length))
-        Assert.Equal({"Node1_ID|Node1_Name||", "1|Node 1 - Element 1||", "||Node2_ID|Node2_Name", "||1|Node 2 - Element 1"}, sheets(0).Take(4))
-        Assert.Equal("||20|Node 2 - Element 20", sheets(3).Last())
+        Dim lines = Sheets()
+        Assert.Equal({65536, 65536, 65536, 23393}, lines.Select(Function(sheet) sheet.Length))
+        Assert.Equal({"Node1_ID|Node1_Name||", "1|Node 1 - Element 1||", "||Node2_ID|Node2_Name", "||1|Node 2 - Element 1"}, lines(0).Take(4))
+        Assert.Equal("||20|Node 2 - Element 20", lines(3).Last())
     End Sub
 
 End Class
