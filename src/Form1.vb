@@ -40,6 +40,9 @@ Public Class Form1
           e.SkipDescendants = True
           e.Row.Band.ColHeadersVisible = False
           e.Row.Band.HeaderVisible = False
+      Else
+          ' A kept row brings its band's column headers back, for its group and those after it.
+          e.Row.Band.ColHeadersVisible = True
       End If
       ' This counts every row the event is raised for, skipped ones included. Counter is never
       ' reset, so the total shown grows with each export.
