@@ -95,7 +95,7 @@ Public Class Form1Tests
             GridOf(form)(1, 0).Value = "al"
             Assert.Equal(7, ClickExcelExport(form))
             Assert.Equal({"Node1_ID|Node1_Name||", "1|Alpha||", "||Node2_ID|Node2_Name", "||1|apple", "||2|berry", "3|Alpine||", "||Node2_ID|Node2_Name", "||1|avocado", "||2|blueberry"}, Sheets()(0))
-            ' A filtered-out child leaves the headers of the groups after it.
+            ' A filtered-out child does not take the header line from the groups after it.
             GridOf(form)(1, 0).Value = ""
             GridOf(form)(3, 0).Value = "a"
             Assert.Equal(16, ClickExcelExport(form))
