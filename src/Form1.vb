@@ -26,7 +26,7 @@ Public Class Form1
     End Sub
 
     Public Sub ExcelExport(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Me.UltraGridExcelExporter1.OutliningStyle = CType(0, OutliningStyle)
+        Me.UltraGridExcelExporter1.OutliningStyle = OutliningStyle.None
         Me.UltraGridExcelExporter1.Export(Me.UltraGrid1, Application.StartupPath & "\export.xls")
 
         MessageBox.Show("Excel Export called " & Counter.ToString & " times the excel export 'initializeRow' event")
